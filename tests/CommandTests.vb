@@ -1,0 +1,93 @@
+Imports System.IO
+Imports System.Text.RegularExpressions
+Imports RMA.Rhino
+Imports Xunit
+
+''' <summary>
+''' Loads the built plug-in as the start does and runs its commands by their English names.
+''' </summary>
+Public Class CommandTests
+  Private ReadOnly Rhino As New RhinoCommandLine()
+  Private ReadOnly Scripts As List(Of String) = RhUtil.RhinoApp().Scripts
+
+  ''' <summary>Each command's English name and a line of its macro that no other command's holds.</summary>
+  Public Shared ReadOnly Property Rows As New TheoryData(Of String, String) From {
+    {"BOM", "Rhino.ClipboardText CBtext"},
+    {"DeleteObjectData", "Rhino.Print ""Name, real material, and object note data removed from objects."""},
+    {"DetailsTools", "Rhino.Command ""_Detail _Scale 1 "" & dblScale"},
+    {"DotWithData", "Rhino.AddTextDot(strData), CentPoint"},
+    {"EditCustomMaterials", "If objFso.FileExists(FileLocation) Then"},
+    {"HideCurves", "If Rhino.IsCurve(strObject) Then"},
+    {"HidePoints", "Rhino.IsPoint(strObject)"},
+    {"JoinCurvesByClosestEnds", "arrFinalCurve = Rhino.JoinCurves (arrToJoin, vbtrue)"},
+    {"MagicCap", "Rhino.AddPlanarSrf arrToCap"},
+    {"MatchObjectNote", "ObjectNote = Rhino.GetObjectData (strSourceObject, ""ObjectProperties"", ""ObjectNote"")"},
+    {"MatchRealMaterial", "Rhino.SetObjectData strObject, ""ObjectProperties"", ""Material"", ObjectMaterial"},
+    {"NameObjects", "Rhino.ObjectName strObject, Name"},
+    {"ObjectNoteTools", "strResult = Rhino.GetString(""Pick a Object Note tool "",,arrOptions)"},
+    {"Open3dmFileInNewWorkspace", "Rhino.Command ""_Run "" & CHR(34) & strFilename & CHR(34)"},
+    {"OpenSelectedInNewWorkspace", "Rhino.Command ""_-export "" & CHR(34) & strFilePath & CHR(34)"},
+    {"PickScriptFromFolder", "Rhino.Command ""! _-loadscript "" & Chr(34) & strScriptName & Chr(34)"},
+    {"QuickCage", "_CageEdit"},
+    {"RealMaterialTools", "strResult = Rhino.GetString(""Pick a Real Material tool "",,arrOptions)"},
+    {"SelObjectsWithNoObjectNote", "strToCheck = Rhino.GetObjectData (strObject, ""ObjectProperties"", ""ObjectNote"")"},
+    {"SelObjectsWithNoRealMaterial", "strToCheck = Rhino.GetObjectData (strObject, ""ObjectProperties"", ""Material"")"},
+    {"SelUnnamed", "Rhino.Print ""there are no unnamed objects visible"""},
+    {"SetObjectNote", "Rhino.SetObjectData strObject, ""ObjectProperties"", ""ObjectNote"", Note"},
+    {"SetProjectNumber", "Rhino.SetDocumentData ""ProjectInfo"", ""Number"", NewProjectNumber"},
+    {"SetRealMaterial", "Rhino.SetObjectData strObject, ""ObjectProperties"", ""Material"", Material"},
+    {"SplitBoth", "Sub SplitObjectSets (SetA, SetB)"},
+    {"SplitWithEdgesAndCurves", "Rhino.Command ""_split _crv"", vbfalse"},
+    {"TimerTools", "FileLocation = objFso.GetSpecialFolder(2) + ""TimeTracker.txt"""},
+    {"TrimAtLine", "Rhino.Command (""! _Line _BothSides _Pause _Pause _Enter""), vbfalse"},
+    {"TrimAtZero", "Rhino.Command (""! _Line _BothSides 0 _Pause _Enter""), vbfalse"},
+    {"ZoomToUnlockedAll", "Rhino.ZoomSelected ,vbTrue"},
+    {"ZoomToUnlocked", "Rhino.Print ""Zoomed to unlocked."""},
+    {"setx", "_-setpt _pause _xset=yes _yset=no _zset=no _alignment=world _copy=no"""},
+    {"setx_to_0", "_-setpt _pause _xset=yes _yset=no _zset=no _alignment=world _copy=no 0"},
+    {"sety", "_-setpt _pause _yset=yes _zset=no _xset=no _alignment=world _copy=no"""},
+    {"sety_to_0", "_-setpt _pause _yset=yes _zset=no _xset=no _alignment=world _copy=no 0"},
+    {"setz", "_-setpt _pause _zset=yes _yset=no _xset=no _alignment=world _copy=no"""},
+    {"setz_to_0", "_-setpt _pause _zset=yes _yset=no _xset=no _alignment=world _copy=no 0"}
+  }
+
+  Public Sub New()
+    Assert.True(Rhino.LoadPlugIn(Path.Combine(AppContext.BaseDirectory, "App.dll")))
+    Scripts.Clear()
+  End Sub
+
+  Private Function RunAndGetMacro(name As String) As String
+    Assert.Equal("success", Rhino.Execute(name))
+    Return Assert.Single(Scripts)
+  End Function
+
+  <Theory>
+  <MemberData(NameOf(Rows))>
+  Public Sub EachCommandHandsRhinoItsOwnMacro(name As String, definingLine As String)
+    Dim macro = RunAndGetMacro(name)
+    Assert.StartsWith("! -_RunScript (" & vbCrLf, macro)
+    Assert.EndsWith(vbCrLf & ")", macro)
+    Assert.Contains(definingLine, macro)
+  End Sub
+
+  <Fact>
+  Public Sub LoadingRegistersExactlyTheseCommandsWithDistinctIds()
+    Dim expected = Rows.Select(Function(row) CStr(row(0))).OrderBy(Function(n) n, StringComparer.Ordinal)
+    Assert.Equal(expected, Rhino.Commands.Keys.OrderBy(Function(n) n, StringComparer.Ordinal))
+    Assert.Equal(37, Rhino.Commands.Values.Select(Function(c) c.CommandUUID()).Distinct().Count())
+  End Sub
+
+  <Fact>
+  Public Sub ToolsCommandsRunOnlyCommandsThisPlugInRegisters()
+    Dim called As New List(Of String)
+    For Each tools In {"ObjectNoteTools", "RealMaterialTools"}
+      Scripts.Clear()
+      For Each m As Match In Regex.Matches(RunAndGetMacro(tools), "Rhino\.Command ""_?(\w+)""")
+        called.Add(m.Groups(1).Value)
+      Next
+    Next
+    Assert.Equal({"SetObjectNote", "MatchObjectNote", "SelObjectsWithNoObjectNote", "SetRealMaterial",
+                  "MatchRealMaterial", "SelObjectsWithNoRealMaterial", "EditCustomMaterials"}, called)
+    Assert.All(called, Sub(name) Assert.True(Rhino.Commands.ContainsKey(name), name))
+  End Sub
+End Class
