@@ -10,7 +10,7 @@ Public Class CommandTests
   Private ReadOnly Rhino As New RhinoCommandLine()
   Private ReadOnly Scripts As List(Of String) = RhUtil.RhinoApp().Scripts
 
-  ''' <summary>Each command's English name and a line of its macro that no other command's holds.</summary>
+  ''' <summary>Each command's English name and a whole line of its macro that no other command's holds.</summary>
   Public Shared ReadOnly Property Rows As New TheoryData(Of String, String) From {
     {"BOM", "Rhino.ClipboardText CBtext"},
     {"DeleteObjectData", "Rhino.Print ""Name, real material, and object note data removed from objects."""},
@@ -18,7 +18,7 @@ Public Class CommandTests
     {"DotWithData", "Rhino.AddTextDot(strData), CentPoint"},
     {"EditCustomMaterials", "If objFso.FileExists(FileLocation) Then"},
     {"HideCurves", "If Rhino.IsCurve(strObject) Then"},
-    {"HidePoints", "Rhino.IsPoint(strObject)"},
+    {"HidePoints", "If Rhino.IsPoint(strObject) Then"},
     {"JoinCurvesByClosestEnds", "arrFinalCurve = Rhino.JoinCurves (arrToJoin, vbtrue)"},
     {"MagicCap", "Rhino.AddPlanarSrf arrToCap"},
     {"MatchObjectNote", "ObjectNote = Rhino.GetObjectData (strSourceObject, ""ObjectProperties"", ""ObjectNote"")"},
@@ -28,7 +28,7 @@ Public Class CommandTests
     {"Open3dmFileInNewWorkspace", "Rhino.Command ""_Run "" & CHR(34) & strFilename & CHR(34)"},
     {"OpenSelectedInNewWorkspace", "Rhino.Command ""_-export "" & CHR(34) & strFilePath & CHR(34)"},
     {"PickScriptFromFolder", "Rhino.Command ""! _-loadscript "" & Chr(34) & strScriptName & Chr(34)"},
-    {"QuickCage", "_CageEdit"},
+    {"QuickCage", "strCommandText = ""! _CageEdit pause B World XDegree=3 YDegree=3 ZDegree=3 XPointCount="" & NumToExe & "" YPointCount="" & NumToExe & "" ZPointCount="" & NumToExe & "" enter enter"""},
     {"RealMaterialTools", "strResult = Rhino.GetString(""Pick a Real Material tool "",,arrOptions)"},
     {"SelObjectsWithNoObjectNote", "strToCheck = Rhino.GetObjectData (strObject, ""ObjectProperties"", ""ObjectNote"")"},
     {"SelObjectsWithNoRealMaterial", "strToCheck = Rhino.GetObjectData (strObject, ""ObjectProperties"", ""Material"")"},
@@ -38,17 +38,17 @@ Public Class CommandTests
     {"SetRealMaterial", "Rhino.SetObjectData strObject, ""ObjectProperties"", ""Material"", Material"},
     {"SplitBoth", "Sub SplitObjectSets (SetA, SetB)"},
     {"SplitWithEdgesAndCurves", "Rhino.Command ""_split _crv"", vbfalse"},
-    {"TimerTools", "FileLocation = objFso.GetSpecialFolder(2) + ""TimeTracker.txt"""},
+    {"TimerTools", "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""TimeTracker.txt"""},
     {"TrimAtLine", "Rhino.Command (""! _Line _BothSides _Pause _Pause _Enter""), vbfalse"},
     {"TrimAtZero", "Rhino.Command (""! _Line _BothSides 0 _Pause _Enter""), vbfalse"},
     {"ZoomToUnlockedAll", "Rhino.ZoomSelected ,vbTrue"},
     {"ZoomToUnlocked", "Rhino.Print ""Zoomed to unlocked."""},
-    {"setx", "_-setpt _pause _xset=yes _yset=no _zset=no _alignment=world _copy=no"""},
-    {"setx_to_0", "_-setpt _pause _xset=yes _yset=no _zset=no _alignment=world _copy=no 0"},
-    {"sety", "_-setpt _pause _yset=yes _zset=no _xset=no _alignment=world _copy=no"""},
-    {"sety_to_0", "_-setpt _pause _yset=yes _zset=no _xset=no _alignment=world _copy=no 0"},
-    {"setz", "_-setpt _pause _zset=yes _yset=no _xset=no _alignment=world _copy=no"""},
-    {"setz_to_0", "_-setpt _pause _zset=yes _yset=no _xset=no _alignment=world _copy=no 0"}
+    {"setx", "Rhino.Command ""_-setpt _pause _xset=yes _yset=no _zset=no _alignment=world _copy=no"", vbfalse"},
+    {"setx_to_0", "Rhino.Command ""_-setpt _pause _xset=yes _yset=no _zset=no _alignment=world _copy=no 0"", vbfalse"},
+    {"sety", "Rhino.Command ""_-setpt _pause _yset=yes _zset=no _xset=no _alignment=world _copy=no"", vbfalse"},
+    {"sety_to_0", "Rhino.Command ""_-setpt _pause _yset=yes _zset=no _xset=no _alignment=world _copy=no 0"", vbfalse"},
+    {"setz", "Rhino.Command ""_-setpt _pause _zset=yes _yset=no _xset=no _alignment=world _copy=no"", vbfalse"},
+    {"setz_to_0", "Rhino.Command ""_-setpt _pause _zset=yes _yset=no _xset=no _alignment=world _copy=no 0"", vbfalse"}
   }
 
   Public Sub New()
@@ -67,7 +67,7 @@ Public Class CommandTests
     Dim macro = RunAndGetMacro(name)
     Assert.StartsWith("! -_RunScript (" & vbCrLf, macro)
     Assert.EndsWith(vbCrLf & ")", macro)
-    Assert.Contains(definingLine, macro)
+    Assert.Contains(definingLine, macro.Split(vbCrLf).Select(Function(line) line.Trim()))
   End Sub
 
   <Fact>
