@@ -10,7 +10,10 @@ Public Class CommandTests
   Private ReadOnly Rhino As New RhinoCommandLine()
   Private ReadOnly Scripts As List(Of String) = RhUtil.RhinoApp().Scripts
 
-  ''' <summary>Each command's English name and a whole line of its macro that no other command's holds.</summary>
+  ''' <summary>
+  ''' Each command's English name and whole lines of its macro (joined by vbLf) that no other command's
+  ''' holds. A command's later rows hold the lines that mend a fault in its script.
+  ''' </summary>
   Public Shared ReadOnly Property Rows As New TheoryData(Of String, String) From {
     {"BOM", "Rhino.ClipboardText CBtext"},
     {"DeleteObjectData", "Rhino.Print ""Name, real material, and object note data removed from objects."""},
@@ -63,16 +66,17 @@ Public Class CommandTests
 
   <Theory>
   <MemberData(NameOf(Rows))>
-  Public Sub EachCommandHandsRhinoItsOwnMacro(name As String, definingLine As String)
+  Public Sub EachCommandHandsRhinoItsOwnMacro(name As String, definingLines As String)
     Dim macro = RunAndGetMacro(name)
     Assert.StartsWith("! -_RunScript (" & vbCrLf, macro)
     Assert.EndsWith(vbCrLf & ")", macro)
-    Assert.Contains(definingLine, macro.Split(vbCrLf).Select(Function(line) line.Trim()))
+    Dim lines = String.Join(vbLf, macro.Split(vbCrLf).Select(Function(line) line.Trim()))
+    Assert.Contains(vbLf & definingLines & vbLf, vbLf & lines & vbLf)
   End Sub
 
   <Fact>
   Public Sub LoadingRegistersExactlyTheseCommandsWithDistinctIds()
-    Dim expected = Rows.Select(Function(row) CStr(row(0))).OrderBy(Function(n) n, StringComparer.Ordinal)
+    Dim expected = Rows.Select(Function(row) CStr(row(0))).Distinct().OrderBy(Function(n) n, StringComparer.Ordinal)
     Assert.Equal(expected, Rhino.Commands.Keys.OrderBy(Function(n) n, StringComparer.Ordinal))
     Assert.Equal(37, Rhino.Commands.Values.Select(Function(c) c.CommandUUID()).Distinct().Count())
   End Sub
