@@ -90,8 +90,9 @@ Public Class TheDetailsToolsCommand : Inherits RMA.Rhino.MRhinoScriptCommand
         RhinoScriptLine += vbCrLf & vbTab & "Dim strLayout, strDetail, aDetails"
         RhinoScriptLine += vbCrLf & vbTab & "strLayout = Rhino.CurrentView(, False)"
         RhinoScriptLine += vbCrLf & vbTab
-        ' For Each over this result assumes the layout has detail views.
+        ' A layout without detail views gives Null, and the sub exits before the For Each below.
         RhinoScriptLine += vbCrLf & vbTab & "aDetails = Rhino.DetailNames(strLayout, False)"
+        RhinoScriptLine += vbCrLf & vbTab & "If Not IsArray(aDetails) Then Exit Sub"
         RhinoScriptLine += vbCrLf & vbTab
         RhinoScriptLine += vbCrLf & vbTab & "'ask for the display mode to use"
         RhinoScriptLine += vbCrLf & vbTab
@@ -134,6 +135,7 @@ Public Class TheDetailsToolsCommand : Inherits RMA.Rhino.MRhinoScriptCommand
         RhinoScriptLine += vbCrLf & vbTab & "Dim strLayout, strDetail, aDetails, arrObjects"
         RhinoScriptLine += vbCrLf & vbTab & "strLayout = Rhino.CurrentView(, False)"
         RhinoScriptLine += vbCrLf & vbTab & "aDetails = Rhino.DetailNames(strLayout, False)" & vbTab
+        RhinoScriptLine += vbCrLf & vbTab & "If Not IsArray(aDetails) Then Exit Sub"
         RhinoScriptLine += vbCrLf & vbTab & vbTab
         RhinoScriptLine += vbCrLf & vbTab & "For Each strDetail In aDetails"
         RhinoScriptLine += vbCrLf & vbTab & vbTab & vbTab
@@ -185,6 +187,7 @@ Public Class TheDetailsToolsCommand : Inherits RMA.Rhino.MRhinoScriptCommand
         ' Only details whose projection is 1 are kept. The message further down calls these
         ' orthographic. aDetails and aValues grow in step, so index n refers to the same detail in
         ' both.
+        RhinoScriptLine += vbCrLf & vbTab & "If IsArray(aDet) Then"
         RhinoScriptLine += vbCrLf & vbTab & "For i = 0 To UBound(aDet)"
         RhinoScriptLine += vbCrLf & vbTab & vbTab
         RhinoScriptLine += vbCrLf & vbTab & vbTab & "Rhino.CurrentDetail strLayout, aDet(i)"
@@ -201,10 +204,10 @@ Public Class TheDetailsToolsCommand : Inherits RMA.Rhino.MRhinoScriptCommand
         RhinoScriptLine += vbCrLf & vbTab & vbTab
         RhinoScriptLine += vbCrLf & vbTab
         RhinoScriptLine += vbCrLf & vbTab & "Next"
-        RhinoScriptLine += vbCrLf & vbTab
+        RhinoScriptLine += vbCrLf & vbTab & "End If"
         RhinoScriptLine += vbCrLf & vbTab
         ' n starts Empty, which VBScript treats as 0, so this is true when no detail passed the
-        ' projection test.
+        ' projection test, or when the layout has no detail views (DetailNames gives Null).
         RhinoScriptLine += vbCrLf & vbTab & "If n = 0 Then"
         RhinoScriptLine += vbCrLf & vbTab & vbTab & "rhino.print " & Chr(34) & "There are no orthographic views to scale" & Chr(34)
         RhinoScriptLine += vbCrLf & vbTab & vbTab & "Rhino.Enableredraw(True)"
@@ -252,6 +255,9 @@ Public Class TheDetailsToolsCommand : Inherits RMA.Rhino.MRhinoScriptCommand
         RhinoScriptLine += vbCrLf & vbTab & vbTab & vbTab & vbTab & "Exit Sub" & vbTab & vbTab & vbTab
         RhinoScriptLine += vbCrLf & vbTab & vbTab & vbTab & "End If"
         RhinoScriptLine += vbCrLf & vbTab & vbTab & "End If" & vbTab
+        ' A cancelled Options prompt leaves aSel unset, so the sub exits, with redraw still on.
+        RhinoScriptLine += vbCrLf & vbTab & "Else"
+        RhinoScriptLine += vbCrLf & vbTab & vbTab & "Exit Sub"
         RhinoScriptLine += vbCrLf & vbTab & "End If"
         RhinoScriptLine += vbCrLf & vbTab
         RhinoScriptLine += vbCrLf & vbTab
@@ -325,6 +331,7 @@ Public Class TheDetailsToolsCommand : Inherits RMA.Rhino.MRhinoScriptCommand
         RhinoScriptLine += vbCrLf & vbTab & "strLayout = Rhino.CurrentView(, False)"
         RhinoScriptLine += vbCrLf & vbTab
         RhinoScriptLine += vbCrLf & vbTab & "aDetails = Rhino.DetailNames(strLayout, False)"
+        RhinoScriptLine += vbCrLf & vbTab & "If Not IsArray(aDetails) Then Exit Sub"
         RhinoScriptLine += vbCrLf & vbTab & "Dim strCommandString"
         RhinoScriptLine += vbCrLf & vbTab
         ' The text is run exactly as typed, once in each detail, with that detail current.
