@@ -65,7 +65,7 @@ Public Class TheRealMaterialToolsCommand
         script = script & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "Rhino.DeleteObjectData strObject, ""ObjectProperties"", ""Material""" & ChrW(13) & ChrW(10)
         script = script & vbTab & vbTab & vbTab & vbTab & vbTab & "Next" & ChrW(13) & ChrW(10)
         script = script & vbTab & vbTab & vbTab & vbTab & vbTab & "Rhino.Print ""Real Material data removed from objects.""" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
+        script = script & vbTab & vbTab & vbTab & vbTab & vbTab & "Rhino.EnableRedraw(vbTrue)" & ChrW(13) & ChrW(10)
         script = script & vbTab & vbTab & vbTab & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
         script = script & vbTab & vbTab & vbTab & vbTab & "End If" & ChrW(13) & ChrW(10)
         script = script & vbTab & vbTab & vbTab & "Case arrOptions(4)" & ChrW(13) & ChrW(10)

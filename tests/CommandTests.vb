@@ -36,6 +36,7 @@ Public Class CommandTests
     {"PickScriptFromFolder", "Rhino.Command ""! _-loadscript "" & Chr(34) & strScriptName & Chr(34)"},
     {"QuickCage", "strCommandText = ""! _CageEdit pause B World XDegree=3 YDegree=3 ZDegree=3 XPointCount="" & NumToExe & "" YPointCount="" & NumToExe & "" ZPointCount="" & NumToExe & "" enter enter"""},
     {"RealMaterialTools", "strResult = Rhino.GetString(""Pick a Real Material tool "",,arrOptions)"},
+    {"RealMaterialTools", "Rhino.Print ""Real Material data removed from objects.""" & vbLf & "Rhino.EnableRedraw(vbTrue)"},
     {"SelObjectsWithNoObjectNote", "strToCheck = Rhino.GetObjectData (strObject, ""ObjectProperties"", ""ObjectNote"")"},
     {"SelObjectsWithNoRealMaterial", "strToCheck = Rhino.GetObjectData (strObject, ""ObjectProperties"", ""Material"")"},
     {"SelUnnamed", "Rhino.Print ""there are no unnamed objects visible"""},
