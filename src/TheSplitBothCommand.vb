@@ -37,9 +37,9 @@ Public Class TheSplitBothCommand
             "If IsArray(arrGroup1) Then" & vbCrLf & _
             "   Rhino.LockObjects (arrGroup1)" & vbCrLf & _
             "   arrGroup2 = Rhino.GetObjects(""Select second set of objects to split"", 28,vbTrue)" & vbCrLf & _
+            "   Rhino.UnLockObjects (arrGroup1)" & vbCrLf & _
             "  If IsArray(arrGroup2) Then" & vbCrLf & _
             "     'Send it out" & vbCrLf & _
-            "     Rhino.UnLockObjects (arrGroup1)" & vbCrLf & _
             "     SplitObjectSets arrGroup1, arrGroup2" & vbCrLf & _
             "  End If" & vbCrLf & _
             "End If" & vbCrLf & _
@@ -47,7 +47,7 @@ Public Class TheSplitBothCommand
             "'--------------------------------------------------------------------------------------------------" & vbCrLf & _
             "'--------------------------------------------------------------------------------------------------" & vbCrLf & _
             "Sub SplitObjectSets (SetA, SetB)" & vbCrLf & _
-            "Dim SetACutter, SetBCutter, TempCommand, OtherTempCommand, Part, OtherPart, KeeperSetA, KeeperSetB" & vbCrLf & _
+            "Dim SetACutter, SetBCutter, TempCommand, OtherTempCommand, Part, OtherPart, KeeperSetA, KeeperSetB, Pieces" & vbCrLf & _
             "Rhino.EnableRedraw(vbFalse)" & vbCrLf & _
             "'------------- dup sets ------------------" & vbCrLf & _
             "SetACutter = Rhino.CopyObjects (SetA) 'delete this when done" & vbCrLf & _
@@ -75,10 +75,19 @@ Public Class TheSplitBothCommand
             "Rhino.DeleteObjects (SetBCutter)" & vbCrLf & _
             "KeeperSetA = Rhino.GetObjects(""--- keep selected objects ---"", 28,vbTrue,vbTrue,vbTrue)" & vbCrLf & _
             "If IsArray(KeeperSetA) Then" & vbCrLf & _
+            "Pieces = Rhino.LastCreatedObjects" & vbCrLf & _
+            "If IsArray(Pieces) Then" & vbCrLf & _
+            "For Each Part in Pieces" & vbCrLf & _
+            "If Rhino.IsObjectSelected(Part) = 0 Then Rhino.DeleteObject Part" & vbCrLf & _
+            "Next" & vbCrLf & _
+            "End If" & vbCrLf & _
             "Rhino.HideObjects (KeeperSetA)" & vbCrLf & _
             "Else" & vbCrLf & _
             "Rhino.EnableRedraw(vbTrue)" & vbCrLf & _
             "Rhino.messagebox ""Script did not work - quitting script""" & vbCrLf & _
+            "Rhino.DeleteObjects (SetACutter)" & vbCrLf & _
+            "Rhino.ShowObjects (SetB)" & vbCrLf & _
+            "Exit Sub" & vbCrLf & _
             "End If" & vbCrLf & _
             "'-------- now split set B -----------------------" & vbCrLf & _
             "Rhino.UnselectAllObjects" & vbCrLf & _
@@ -98,6 +107,12 @@ Public Class TheSplitBothCommand
             "Rhino.Command ""_NoEcho "" & TempCommand & "" _Split"" & OtherTempCommand & "" enter"" ' set B is now split." & vbCrLf & _
             "KeeperSetB = Rhino.GetObjects(""--- keep selected objects B ---"", 28,vbTrue,vbTrue,vbTrue)" & vbCrLf & _
             "If IsArray(KeeperSetB) Then" & vbCrLf & _
+            "Pieces = Rhino.LastCreatedObjects" & vbCrLf & _
+            "If IsArray(Pieces) Then" & vbCrLf & _
+            "For Each Part in Pieces" & vbCrLf & _
+            "If Rhino.IsObjectSelected(Part) = 0 Then Rhino.DeleteObject Part" & vbCrLf & _
+            "Next" & vbCrLf & _
+            "End If" & vbCrLf & _
             "Else" & vbCrLf & _
             "Rhino.EnableRedraw(vbTrue)" & vbCrLf & _
             "Rhino.messagebox ""Script did not work - quitting script""" & vbCrLf & _
