@@ -97,6 +97,10 @@ Public Class TheQuickCageCommand
         script = script & vbTab & vbTab & vbTab & vbTab & "NumToExe = 15" & ChrW(13) & ChrW(10)
         script = script & vbTab & vbTab & vbTab & "Case ""sixteen""" & ChrW(13) & ChrW(10)
         script = script & vbTab & vbTab & vbTab & vbTab & "NumToExe = 16" & ChrW(13) & ChrW(10)
+        ' "custom" asks for the count itself, and Escape there ends the command.
+        script = script & vbTab & vbTab & vbTab & "Case ""custom""" & ChrW(13) & ChrW(10)
+        script = script & vbTab & vbTab & vbTab & vbTab & "NumToExe = Rhino.GetInteger(""Number of edit points"", 4)" & ChrW(13) & ChrW(10)
+        script = script & vbTab & vbTab & vbTab & vbTab & "If IsNull(NumToExe) Then Exit Sub" & ChrW(13) & ChrW(10)
         script = script & vbTab & vbTab & "End Select" & ChrW(13) & ChrW(10)
         script = script & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
         ' The one count is repeated for X, Y and Z, so "six" yields XPointCount=6 YPointCount=6

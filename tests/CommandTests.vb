@@ -35,6 +35,7 @@ Public Class CommandTests
     {"OpenSelectedInNewWorkspace", "Rhino.Command ""_-export "" & CHR(34) & strFilePath & CHR(34)"},
     {"PickScriptFromFolder", "Rhino.Command ""! _-loadscript "" & Chr(34) & strScriptName & Chr(34)"},
     {"QuickCage", "strCommandText = ""! _CageEdit pause B World XDegree=3 YDegree=3 ZDegree=3 XPointCount="" & NumToExe & "" YPointCount="" & NumToExe & "" ZPointCount="" & NumToExe & "" enter enter"""},
+    {"QuickCage", "Case ""custom""" & vbLf & "NumToExe = Rhino.GetInteger(""Number of edit points"", 4)" & vbLf & "If IsNull(NumToExe) Then Exit Sub"},
     {"RealMaterialTools", "strResult = Rhino.GetString(""Pick a Real Material tool "",,arrOptions)"},
     {"RealMaterialTools", "Rhino.Print ""Real Material data removed from objects.""" & vbLf & "Rhino.EnableRedraw(vbTrue)"},
     {"SelObjectsWithNoObjectNote", "strToCheck = Rhino.GetObjectData (strObject, ""ObjectProperties"", ""ObjectNote"")"},
