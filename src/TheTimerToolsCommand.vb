@@ -58,6 +58,7 @@ Public Class TheTimerToolsCommand
         "	If IsNull(strProjectNumber) Then" & vbCrLf & _
         "		Call SetProjectNumber()" & vbCrLf & _
         "		strProjectNumber = Rhino.GetDocumentData(""ProjectInfo"", ""Number"")" & vbCrLf & _
+        "		If IsNull(strProjectNumber) Then Exit Sub" & vbCrLf & _
         "	End If" & vbCrLf & _
         "	" & vbCrLf & _
         "	" & vbCrLf & _
@@ -97,7 +98,7 @@ Public Class TheTimerToolsCommand
         "				strLine = strNextLine" & vbCrLf & _
         "			End If" & vbCrLf & _
         "		Wend" & vbCrLf & _
-        "		" & vbCrLf & _
+        "		objFile.Close" & vbCrLf & _
         "		" & vbCrLf & _
         "		Dim strNewChoicePlusNumber, ThingLen, strOldChoicePlusNumber" & vbCrLf & _
         "		" & vbCrLf & _
