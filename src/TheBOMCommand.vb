@@ -97,7 +97,7 @@ strScript = strScript & "	" & vbCrLf
 strScript = strScript & "	Set objFso = CreateObject(""Scripting.FileSystemObject"")" & vbCrLf
 ' GetSpecialFolder(2) is the temporary folder, so the materials table lives there and is shared by
 ' every run.
-strScript = strScript & "	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""MaterialSpecificGravityList.ini""" & vbCrLf
+strScript = strScript & "	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\MaterialSpecificGravityList.ini""" & vbCrLf
 ' The default list is written only when the file is first created. An existing file is never
 ' overwritten, so user edits survive, and changes to DefaultText only reach machines that do not
 ' have the file yet.

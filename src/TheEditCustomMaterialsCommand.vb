@@ -86,7 +86,7 @@ Public Class TheEditCustomMaterialsCommand
     rc = rc & "	" & vbCrLf
     rc = rc & "	Set objFso = CreateObject(""Scripting.FileSystemObject"")" & vbCrLf
     ' GetSpecialFolder(2) is the temporary folder, so the list is kept there between runs.
-    rc = rc & "	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""MaterialSpecificGravityList.ini""" & vbCrLf
+    rc = rc & "	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\MaterialSpecificGravityList.ini""" & vbCrLf
     rc = rc & "	If objFso.FileExists(FileLocation) Then" & vbCrLf
     rc = rc & "		" & vbCrLf
     ' An existing list is handed to Rhino's _Run command. vbFalse keeps the command from being

@@ -40,7 +40,7 @@ Public Class TheOpenSelectedInNewWorkspaceCommand
         script = script & vbTab & vbTab & "Set objFso = CreateObject(""Scripting.FileSystemObject"")" & ChrW(13) & ChrW(10)
         ' Special folder 2 is the temporary folder. Every run writes the same file name, so each
         ' export replaces the one before.
-        script = script & vbTab & vbTab & "strFilePath = objFso.GetSpecialFolder(2) + ""tempfile.3dm""" & ChrW(13) & ChrW(10)
+        script = script & vbTab & vbTab & "strFilePath = objFso.GetSpecialFolder(2) + ""\tempfile.3dm""" & ChrW(13) & ChrW(10)
         ' The dashed export runs without its dialog, and the quotes keep a path with spaces whole.
         ' Export has to finish before the file is opened below.
         script = script & vbTab & vbTab & "Rhino.Command ""_-export "" & CHR(34) & strFilePath & CHR(34)" & ChrW(13) & ChrW(10)

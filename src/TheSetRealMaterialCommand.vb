@@ -88,7 +88,7 @@ Inherits RMA.Rhino.MRhinoScriptCommand
 	strScript = strScript & vbTab & "Set objFso = CreateObject(""Scripting.FileSystemObject"")"   & vbCrLf
 	' GetSpecialFolder(2) is the temporary folder, so the list is per user. If the file is
 	' removed, the next run writes the defaults again.
-	strScript = strScript & vbTab & "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""MaterialSpecificGravityList.ini"""   & vbCrLf
+	strScript = strScript & vbTab & "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\MaterialSpecificGravityList.ini"""   & vbCrLf
 	' The default text is written only when the file is absent, so edits to an existing list
 	' survive later runs.
 	strScript = strScript & vbTab & "If Not objFso.FileExists(FileLocation) Then"   & vbCrLf

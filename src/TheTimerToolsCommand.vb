@@ -63,7 +63,7 @@ Public Class TheTimerToolsCommand
         "	" & vbCrLf & _
         "	" & vbCrLf & _
         "	Set objFso = CreateObject(""Scripting.FileSystemObject"")" & vbCrLf & _
-        "	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""TimeTracker.txt""" & vbCrLf & _
+        "	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\TimeTracker.txt""" & vbCrLf & _
         "	If Not objFso.FileExists(FileLocation) Then" & vbCrLf & _
         "		objFso.CreateTextFile(FileLocation)" & vbCrLf & _
         "	End If" & vbCrLf & _
@@ -156,7 +156,7 @@ Public Class TheTimerToolsCommand
         "	Dim objFso" & vbCrLf & _
         "	" & vbCrLf & _
         "	Set objFso = CreateObject(""Scripting.FileSystemObject"")" & vbCrLf & _
-        "	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""TimeTracker.txt""" & vbCrLf & _
+        "	Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\TimeTracker.txt""" & vbCrLf & _
         "	If Not objFso.FileExists(FileLocation) Then" & vbCrLf & _
         "		objFso.CreateTextFile(FileLocation)" & vbCrLf & _
         "	End If" & vbCrLf & _

@@ -50,7 +50,7 @@ Public Class CommandTests
     {"SplitBoth", "If Rhino.IsObjectSelected(Part) = 0 Then Rhino.DeleteObject Part" & vbLf & "Next" & vbLf & "End If" & vbLf & "Rhino.HideObjects (KeeperSetA)"},
     {"SplitBoth", "If IsArray(KeeperSetB) Then" & vbLf & "Pieces = Rhino.LastCreatedObjects" & vbLf & "If IsArray(Pieces) Then" & vbLf & "For Each Part in Pieces" & vbLf & "If Rhino.IsObjectSelected(Part) = 0 Then Rhino.DeleteObject Part"},
     {"SplitWithEdgesAndCurves", "Rhino.Command ""_split _crv"", vbfalse"},
-    {"TimerTools", "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""TimeTracker.txt"""},
+    {"TimerTools", "Dim FileLocation : FileLocation = objFso.GetSpecialFolder(2) + ""\TimeTracker.txt"""},
     {"TimerTools", "Wend" & vbLf & "objFile.Close"},
     {"TrimAtLine", "Rhino.Command (""! _Line _BothSides _Pause _Pause _Enter""), vbfalse"},
     {"TrimAtZero", "Rhino.Command (""! _Line _BothSides 0 _Pause _Enter""), vbfalse"},
