@@ -69,10 +69,10 @@ Public Class ThePickScriptFromFolderCommand
         script = script & vbTab & vbTab & "For Each File In Files" & ChrW(13) & ChrW(10)
         script = script & vbTab & vbTab & vbTab & "FilePath = File.Path" & ChrW(13) & ChrW(10)
         script = script & vbTab & vbTab & vbTab & "FileName = File.Name" & ChrW(13) & ChrW(10)
-        ' Only the last three characters are compared, and the comparison is case-sensitive.
-        ' "a.rvb" matches and "a.RVB" does not.
+        ' Only the last three characters are compared, in lower case, so "a.rvb" and "a.RVB" both
+        ' match.
         script = script & vbTab & vbTab & vbTab & "FileExtension = Right(FileName, 3)" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "If FileExtension = TargetExtension Then" & ChrW(13) & ChrW(10)
+        script = script & vbTab & vbTab & vbTab & "If LCase(FileExtension) = TargetExtension Then" & ChrW(13) & ChrW(10)
         ' ReDim Preserve keeps earlier names while the array grows by one per match. FileCount is
         ' both the next index and the count, so after 3 matches indices 0 to 2 hold names and
         ' FileCount is 3.
