@@ -47,7 +47,7 @@ Public Class TheSplitBothCommand
             "'--------------------------------------------------------------------------------------------------" & vbCrLf & _
             "'--------------------------------------------------------------------------------------------------" & vbCrLf & _
             "Sub SplitObjectSets (SetA, SetB)" & vbCrLf & _
-            "Dim SetACutter, SetBCutter, TempCommand, OtherTempCommand, Part, OtherPart, KeeperSetA, KeeperSetB, Pieces" & vbCrLf & _
+            "Dim SetACutter, SetBCutter, TempCommand, OtherTempCommand, Part, OtherPart, KeeperSetA, KeeperSetB" & vbCrLf & _
             "Rhino.EnableRedraw(vbFalse)" & vbCrLf & _
             "'------------- dup sets ------------------" & vbCrLf & _
             "SetACutter = Rhino.CopyObjects (SetA) 'delete this when done" & vbCrLf & _
@@ -75,12 +75,7 @@ Public Class TheSplitBothCommand
             "Rhino.DeleteObjects (SetBCutter)" & vbCrLf & _
             "KeeperSetA = Rhino.GetObjects(""--- keep selected objects ---"", 28,vbTrue,vbTrue,vbTrue)" & vbCrLf & _
             "If IsArray(KeeperSetA) Then" & vbCrLf & _
-            "Pieces = Rhino.LastCreatedObjects" & vbCrLf & _
-            "If IsArray(Pieces) Then" & vbCrLf & _
-            "For Each Part in Pieces" & vbCrLf & _
-            "If Rhino.IsObjectSelected(Part) = 0 Then Rhino.DeleteObject Part" & vbCrLf & _
-            "Next" & vbCrLf & _
-            "End If" & vbCrLf & _
+            "DeleteUnkeptPieces" & vbCrLf & _
             "Rhino.HideObjects (KeeperSetA)" & vbCrLf & _
             "Else" & vbCrLf & _
             "Rhino.EnableRedraw(vbTrue)" & vbCrLf & _
@@ -107,12 +102,7 @@ Public Class TheSplitBothCommand
             "Rhino.Command ""_NoEcho "" & TempCommand & "" _Split"" & OtherTempCommand & "" enter"" ' set B is now split." & vbCrLf & _
             "KeeperSetB = Rhino.GetObjects(""--- keep selected objects B ---"", 28,vbTrue,vbTrue,vbTrue)" & vbCrLf & _
             "If IsArray(KeeperSetB) Then" & vbCrLf & _
-            "Pieces = Rhino.LastCreatedObjects" & vbCrLf & _
-            "If IsArray(Pieces) Then" & vbCrLf & _
-            "For Each Part in Pieces" & vbCrLf & _
-            "If Rhino.IsObjectSelected(Part) = 0 Then Rhino.DeleteObject Part" & vbCrLf & _
-            "Next" & vbCrLf & _
-            "End If" & vbCrLf & _
+            "DeleteUnkeptPieces" & vbCrLf & _
             "Else" & vbCrLf & _
             "Rhino.EnableRedraw(vbTrue)" & vbCrLf & _
             "Rhino.messagebox ""Script did not work - quitting script""" & vbCrLf & _
@@ -122,6 +112,16 @@ Public Class TheSplitBothCommand
             "Rhino.UnselectAllObjects" & vbCrLf & _
             "Rhino.EnableRedraw(vbTrue)" & vbCrLf & _
             "' splitting done ------------------------" & vbCrLf & _
+            "End Sub" & vbCrLf & _
+            "'--------------------------------------------------------------------------------------------------" & vbCrLf & _
+            "Sub DeleteUnkeptPieces" & vbCrLf & _
+            "Dim Pieces, Part" & vbCrLf & _
+            "Pieces = Rhino.LastCreatedObjects" & vbCrLf & _
+            "If IsArray(Pieces) Then" & vbCrLf & _
+            "For Each Part in Pieces" & vbCrLf & _
+            "If Rhino.IsObjectSelected(Part) = 0 Then Rhino.DeleteObject Part" & vbCrLf & _
+            "Next" & vbCrLf & _
+            "End If" & vbCrLf & _
             "End Sub" & vbCrLf & _
             "'--------------------------------------------------------------------------------------------------" & vbCrLf & _
             "GetTwoSetsOfObjects" & vbCrLf & _
