@@ -25,50 +25,50 @@ Public Class TheNameObjectsCommand
         LibraryLoader_9e391be5_c37e_4dd5_e960_8d4819c5b40b.LoadLibraries()
 
         Dim script As String
-        script = "! -_RunScript (" & ChrW(13) & ChrW(10)
-        script = script & "Option Explicit" & ChrW(13) & ChrW(10)
-        script = script & "Sub NameMany()" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "Rhino.Print ""V1.0 - Plugin created by Sam Example - www.tools.example""" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "Dim arrObjects, Name, OldName, strObject" & ChrW(13) & ChrW(10)
+        script = "! -_RunScript (" & vbCrLf
+        script = script & "Option Explicit" & vbCrLf
+        script = script & "Sub NameMany()" & vbCrLf
+        script = script & vbTab & "Rhino.Print ""V1.0 - Plugin created by Sam Example - www.tools.example""" & vbCrLf
+        script = script & vbTab & vbTab & "" & vbCrLf
+        script = script & vbTab & "Dim arrObjects, Name, OldName, strObject" & vbCrLf
         ' The empty third argument keeps the default, and True lets objects selected before the
         ' command count as the pick.
-        script = script & vbTab & "arrObjects = Rhino.GetObjects(""Select objects to rename"", 1 + 4 + 8 + 16 + 32 + 4096,, True)" & ChrW(13) & ChrW(10)
+        script = script & vbTab & "arrObjects = Rhino.GetObjects(""Select objects to rename"", 1 + 4 + 8 + 16 + 32 + 4096,, True)" & vbCrLf
         ' Clearing the selection here lets the loop highlight only the object currently being
         ' named.
-        script = script & vbTab & "Rhino.UnselectAllObjects()" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "If IsArray(arrObjects) Then" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "For Each strObject In arrObjects" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "Rhino.SelectObject(strObject)" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "OldName = Rhino.ObjectName(strObject)" & ChrW(13) & ChrW(10)
+        script = script & vbTab & "Rhino.UnselectAllObjects()" & vbCrLf
+        script = script & vbTab & "" & vbCrLf
+        script = script & vbTab & "If IsArray(arrObjects) Then" & vbCrLf
+        script = script & vbTab & vbTab & "For Each strObject In arrObjects" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "Rhino.SelectObject(strObject)" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "OldName = Rhino.ObjectName(strObject)" & vbCrLf
         ' Unnamed objects return Null, so the default offered in the box becomes empty text.
-        script = script & vbTab & vbTab & vbTab & "If IsNull(OldName) Then" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & vbTab & "OldName = """"" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "End If" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "Name = Rhino.StringBox(""Name to assign"", OldName, ""Name Objects"")" & ChrW(13) & ChrW(10)
+        script = script & vbTab & vbTab & vbTab & "If IsNull(OldName) Then" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & vbTab & "OldName = """"" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "End If" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "Name = Rhino.StringBox(""Name to assign"", OldName, ""Name Objects"")" & vbCrLf
         ' An empty entry or a closed box both go to Else, since comparing Null gives Null and If
         ' treats that as false. Naming then stops for all remaining objects, and names already set
         ' stay.
-        script = script & vbTab & vbTab & vbTab & "If Name <> """" Then" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & vbTab & "Rhino.ObjectName strObject, Name" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "Else" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & vbTab & "Rhino.UnselectObject strObject" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & vbTab & "Rhino.Print ""Naming cancelled.""" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & vbTab & "Exit Sub" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "End If" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "Rhino.UnselectObject(strObject)" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "Next" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "Else " & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "Rhino.Print ""nothing selected""" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "End If" & ChrW(13) & ChrW(10)
-        script = script & "End Sub" & ChrW(13) & ChrW(10)
+        script = script & vbTab & vbTab & vbTab & "If Name <> """" Then" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & vbTab & "Rhino.ObjectName strObject, Name" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "Else" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & vbTab & "Rhino.UnselectObject strObject" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & vbTab & "Rhino.Print ""Naming cancelled.""" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & vbTab & "Exit Sub" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "End If" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "Rhino.UnselectObject(strObject)" & vbCrLf
+        script = script & vbTab & vbTab & "Next" & vbCrLf
+        script = script & vbTab & vbTab & "" & vbCrLf
+        script = script & vbTab & "Else " & vbCrLf
+        script = script & vbTab & vbTab & "Rhino.Print ""nothing selected""" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "" & vbCrLf
+        script = script & vbTab & "End If" & vbCrLf
+        script = script & "End Sub" & vbCrLf
         ' The Sub above is only defined; this line runs it.
-        script = script & "NameMany" & ChrW(13) & ChrW(10)
+        script = script & "NameMany" & vbCrLf
         script = script & ")"
 
         RMA.Rhino.RhUtil.RhinoApp().RunScript(script, 0)

@@ -25,19 +25,19 @@ Public Class TheOpen3dmFileInNewWorkspaceCommand
         LibraryLoader_9e391be5_c37e_4dd5_e960_8d4819c5b40b.LoadLibraries()
 
         Dim script As String
-        script = "! -_RunScript (" & ChrW(13) & ChrW(10)
-        script = script & "Option Explicit" & ChrW(13) & ChrW(10)
-        script = script & "OpenFileInNewWindow" & ChrW(13) & ChrW(10)
-        script = script & "Sub OpenFileInNewWindow" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "Dim strFilename" & ChrW(13) & ChrW(10)
+        script = "! -_RunScript (" & vbCrLf
+        script = script & "Option Explicit" & vbCrLf
+        script = script & "OpenFileInNewWindow" & vbCrLf
+        script = script & "Sub OpenFileInNewWindow" & vbCrLf
+        script = script & vbTab & "Dim strFilename" & vbCrLf
         ' Null on cancel, so nothing is run.
-        script = script & vbTab & "strFilename = Rhino.OpenFileName(""Open"", ""Rhino 4 Files (*.3DM)|*.3DM||"")" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "If Not IsNull(strFilename) Then" & ChrW(13) & ChrW(10)
+        script = script & vbTab & "strFilename = Rhino.OpenFileName(""Open"", ""Rhino 4 Files (*.3DM)|*.3DM||"")" & vbCrLf
+        script = script & vbTab & "If Not IsNull(strFilename) Then" & vbCrLf
         ' CHR(34) wraps the path in quotes so a path with spaces stays one argument on the command
         ' line.
-        script = script & vbTab & vbTab & "Rhino.Command ""_Run "" & CHR(34) & strFilename & CHR(34)" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "End If" & ChrW(13) & ChrW(10)
-        script = script & "End Sub" & ChrW(13) & ChrW(10)
+        script = script & vbTab & vbTab & "Rhino.Command ""_Run "" & CHR(34) & strFilename & CHR(34)" & vbCrLf
+        script = script & vbTab & "End If" & vbCrLf
+        script = script & "End Sub" & vbCrLf
         script = script & ")"
 
         RMA.Rhino.RhUtil.RhinoApp().RunScript(script, 0)

@@ -25,51 +25,51 @@ Public Class TheSelObjectsWithNoObjectNoteCommand
         LibraryLoader_9e391be5_c37e_4dd5_e960_8d4819c5b40b.LoadLibraries()
 
         Dim script As String
-        script = "! -_RunScript (" & ChrW(13) & ChrW(10)
-        script = script & "Option Explicit" & ChrW(13) & ChrW(10)
-        script = script & "Call Main()" & ChrW(13) & ChrW(10)
-        script = script & "Sub Main()" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "Rhino.Print ""Plugin created by Sam Example - www.tools.example""" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "Dim arrObjects, strToCheck, strObject, Tester" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "" & ChrW(13) & ChrW(10)
+        script = "! -_RunScript (" & vbCrLf
+        script = script & "Option Explicit" & vbCrLf
+        script = script & "Call Main()" & vbCrLf
+        script = script & "Sub Main()" & vbCrLf
+        script = script & vbTab & "Rhino.Print ""Plugin created by Sam Example - www.tools.example""" & vbCrLf
+        script = script & vbTab & "" & vbCrLf
+        script = script & vbTab & "Dim arrObjects, strToCheck, strObject, Tester" & vbCrLf
+        script = script & vbTab & "" & vbCrLf
         ' Redraw stays off for the whole scan so the selection changes show once at the end. It is
         ' turned back on after both branches.
-        script = script & vbTab & "Rhino.EnableRedraw(vbFalse)" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "Tester = False" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "" & ChrW(13) & ChrW(10)
+        script = script & vbTab & "Rhino.EnableRedraw(vbFalse)" & vbCrLf
+        script = script & vbTab & "Tester = False" & vbCrLf
+        script = script & vbTab & "" & vbCrLf
         ' A non-array result means there are no objects, and the Else branch reports no results.
-        script = script & vbTab & "arrObjects = Rhino.NormalObjects" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "If IsArray(arrObjects) Then" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
+        script = script & vbTab & "arrObjects = Rhino.NormalObjects" & vbCrLf
+        script = script & vbTab & "If IsArray(arrObjects) Then" & vbCrLf
+        script = script & vbTab & vbTab & "" & vbCrLf
         ' Clearing the selection first means that only matching objects are selected afterwards.
-        script = script & vbTab & vbTab & "Rhino.UnselectObjects arrObjects" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "For Each strObject In arrObjects" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "strToCheck = Rhino.GetObjectData (strObject, ""ObjectProperties"", ""ObjectNote"")" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "'strName = Rhino.ObjectName (strObject)" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
+        script = script & vbTab & vbTab & "Rhino.UnselectObjects arrObjects" & vbCrLf
+        script = script & vbTab & vbTab & "" & vbCrLf
+        script = script & vbTab & vbTab & "" & vbCrLf
+        script = script & vbTab & vbTab & "For Each strObject In arrObjects" & vbCrLf
+        script = script & vbTab & vbTab & "" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "strToCheck = Rhino.GetObjectData (strObject, ""ObjectProperties"", ""ObjectNote"")" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "'strName = Rhino.ObjectName (strObject)" & vbCrLf
+        script = script & vbTab & vbTab & "" & vbCrLf
         ' An object with no note entry reads as Null here.
-        script = script & vbTab & vbTab & vbTab & "If IsNull(strToCheck) Then" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & vbTab & "Rhino.SelectObject (strObject)" & ChrW(13) & ChrW(10)
+        script = script & vbTab & vbTab & vbTab & "If IsNull(strToCheck) Then" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & vbTab & "Rhino.SelectObject (strObject)" & vbCrLf
         ' Tester records whether anything was selected, so "there are no results" prints only when
         ' nothing matched.
-        script = script & vbTab & vbTab & vbTab & vbTab & "Tester = True" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "End If" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "Next" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "If Tester = False Then" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "Rhino.Print ""there are no results""" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "End If" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & vbTab & "" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "Else" & ChrW(13) & ChrW(10)
-        script = script & vbTab & vbTab & "Rhino.Print ""there are no results""" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "End If" & ChrW(13) & ChrW(10)
-        script = script & vbTab & "Rhino.EnableRedraw(vbtrue)" & ChrW(13) & ChrW(10)
-        script = script & "End Sub" & ChrW(13) & ChrW(10)
+        script = script & vbTab & vbTab & vbTab & vbTab & "Tester = True" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "End If" & vbCrLf
+        script = script & vbTab & vbTab & "" & vbCrLf
+        script = script & vbTab & vbTab & "Next" & vbCrLf
+        script = script & vbTab & vbTab & "" & vbCrLf
+        script = script & vbTab & vbTab & "If Tester = False Then" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "Rhino.Print ""there are no results""" & vbCrLf
+        script = script & vbTab & vbTab & "End If" & vbCrLf
+        script = script & vbTab & vbTab & vbTab & "" & vbCrLf
+        script = script & vbTab & "Else" & vbCrLf
+        script = script & vbTab & vbTab & "Rhino.Print ""there are no results""" & vbCrLf
+        script = script & vbTab & "End If" & vbCrLf
+        script = script & vbTab & "Rhino.EnableRedraw(vbtrue)" & vbCrLf
+        script = script & "End Sub" & vbCrLf
         script = script & ")"
 
         RMA.Rhino.RhUtil.RhinoApp().RunScript(script, 0)
